@@ -79,6 +79,7 @@ Public Class frmBrowse
         If My.Computer.Registry.GetValue(Me.txtSubkey.Text, "iTunesHelper", "Notfound") = "Notfound" Then
             If MsgBox("iByte has detected that iTunes is not installed, which is required for this feature to function. If iTunes is installed and you want to continue, press Yes, otherwise, press No and install iTunes, then try again.", MsgBoxStyle.YesNo, "iTunes Not Detected") = MsgBoxResult.No Then
                 Me.Close()
+                Exit Sub
             End If
         End If
         ' The delay timer, set to 10 ms, starts the database read just after the form appears, not
