@@ -1,0 +1,130 @@
+''' <summary>
+''' One test a job, through the forms as the program joins them: a home window's link opens the
+''' browser, which reads the iPod on its own thread.
+''' </summary>
+Public Class JobTests
+    Implements IDisposable
+
+    Sub Dispose() Implements IDisposable.Dispose
+        CloseAll()
+    End Sub
+
+    <Fact>
+    Public Sub HomeLinkOpensTheBrowser()
+        Dim browser As frmBrowse = OpenBrowser(StandIniPod)
+
+        Assert.True(browser.Visible)
+        Assert.Empty(HomeWindows)
+    End Sub
+
+    <Fact>
+    Public Sub NoAtTheiTunesQuestionClosesTheBrowserAndShowsHome()
+        Dim home As New Form1
+        home.Show()
+        Using d As New Dialogs
+            d.Answer("iTunes Not Detected", "No")
+            ClickLink(home.LinkLabel1)
+            WaitFor(Function() Browsers().Length = 0)
+        End Using
+
+        Assert.True(home.Visible)
+    End Sub
+
+    <Fact>
+    Public Sub BrowserListsTheSongsOfTheiPod()
+        Dim browser As frmBrowse = OpenBrowser(StandIniPod)
+
+        Assert.Equal(New String() {
+            "Morning Tide|Harbour Lights|Coastlines|3:05|3|0",
+            "GlassSteps|Nora Vale|Quiet Rooms|3:34|5|1",
+            "Long Road|Pine and Ash|Field Notes|62:03|0|2"}, Rows(browser))
+    End Sub
+
+    <Fact>
+    Public Sub CancelWhileLoadingReturnsHome()
+        Pub.iPodDrive = WriteiPod(3000)
+        Dim home As New Form1
+        home.Show()
+        Using d As New Dialogs
+            d.Answer("iTunes Not Detected", "Yes")
+            ClickLink(home.LinkLabel1)
+            WaitFor(Function() Browsers().Length = 1 AndAlso Browsers()(0).Label1.Text.StartsWith("Processing Track"))
+        End Using
+        ClickLink(Browsers()(0).LinkLabel1)
+
+        WaitFor(Function() Browsers().Length = 0)
+        Assert.Single(HomeWindows)
+    End Sub
+
+    <Fact>
+    Public Sub SelectAllAndUnselectAllTickEveryRow()
+        Dim browser As frmBrowse = OpenBrowser(StandIniPod)
+        Dim list As ListView = CType(Member(browser, "ListView1"), ListView)
+
+        ClickLink(browser.LinkLabel4)
+        Assert.Equal(3, list.CheckedItems.Count)
+        ClickLink(browser.LinkLabel5)
+        Assert.Equal(0, list.CheckedItems.Count)
+    End Sub
+
+    <Fact>
+    Public Sub CopySelectedSongsCopiesTheTickedSongsAndOverwritesNone()
+        Dim browser As frmBrowse = OpenBrowser(StandIniPod)
+        Dim folder As String = NewFolder()
+        CType(Member(browser, "ListView1"), ListView).Items(1).Checked = True
+        CType(Member(browser, "FolderBrowserDialog1"), FolderBrowserDialog).SelectedPath = folder
+
+        Using d As New Dialogs
+            d.Answer("Browse For Folder", "OK")
+            d.Answer("Confirm File Copy", "Yes")
+            ClickLink(browser.LinkLabel3)
+            Assert.Equal("Copied GlassSteps", browser.Label3.Text)
+            ClickLink(browser.LinkLabel3)
+            Assert.Equal("Failed to copy GlassSteps", browser.Label3.Text)
+        End Using
+
+        Assert.Equal(New String() {IO.Path.Combine(folder, "GlassSteps.mp3")}, IO.Directory.GetFiles(folder))
+    End Sub
+
+    <Fact>
+    Public Sub CloseReturnsHome()
+        Dim browser As frmBrowse = OpenBrowser(StandIniPod)
+
+        ClickLink(browser.LinkLabel2)
+
+        Assert.False(browser.Visible)
+        Assert.Single(HomeWindows)
+    End Sub
+
+    <Fact>
+    Public Sub BrowserDragsAndItsButtonsHoverAndWork()
+        Dim browser As frmBrowse = OpenBrowser(StandIniPod)
+        Cursor.Position = New Point(300, 300)
+
+        Raise(browser, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 20, 10, 0))
+        WaitFor(Function() browser.Location = New Point(280, 290))
+        Raise(browser, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 20, 10, 0))
+
+        Raise(browser.button_minimize, "OnMouseEnter", EventArgs.Empty)
+        Assert.True(browser.button_minimize_over.Visible)
+        Raise(browser.button_minimize_over, "OnMouseLeave", EventArgs.Empty)
+        Assert.False(browser.button_minimize_over.Visible)
+        Raise(browser.button_close, "OnClick", EventArgs.Empty)
+        WaitFor(Function() Browsers().Length = 0)
+        Assert.Single(HomeWindows)
+    End Sub
+
+    <Fact>
+    Public Sub ClosingTheBrowserSavesTheSettingsThatTheNextStartLoads()
+        Dim browser As frmBrowse = OpenBrowser(StandIniPod)
+        browser.Location = New Point(123, 45)
+        Pub.songDestDirectory = "/music"
+        browser.Close()
+        Assert.Equal("123", GetSetting("iByte", "Settings", "winLeft"))
+        Pub.songDestDirectory = ""
+
+        OpenBrowser(StandIniPod)
+
+        Assert.Equal("/music", Pub.songDestDirectory)
+    End Sub
+End Class
