@@ -645,6 +645,8 @@ Public Class frmBrowse
             If Pub.iPodDrive.EndsWith("\") Then
                 Pub.iPodDrive = Pub.iPodDrive.Substring(0, Pub.iPodDrive.Length - 1)
             End If
+            ' The double-click joins this drive with the song's Location
+            Globals.iPod = Pub.iPodDrive
 
             ' Add in the appropriate references to file and paths
             If Pub.iPodDrive.IndexOf("\iPod_Control\iTunes\iTunesDB") < 0 Then

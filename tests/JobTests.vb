@@ -87,6 +87,16 @@ Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub DoubleClickOpensTheSongsFileOnTheiPod()
+        Dim browser As frmBrowse = OpenBrowser(StandIniPod)
+        Dim songs As Types.SONG_OBJECT() = CType(Member(browser, "iPodSongs"), Types.SONG_OBJECT())
+
+        ' The path that ListView1_DoubleClick hands to Process.Start.
+        Dim songPath As String = Globals.iPod & songs(0).Location
+        Assert.Equal(IO.Path.Combine(StandIniPod, "iPod_Control", "Music", "F00", "ABCD.mp3"), IO.Path.GetFullPath(songPath))
+    End Sub
+
+    <Fact>
     Public Sub CloseReturnsHome()
         Dim browser As frmBrowse = OpenBrowser(StandIniPod)
 
