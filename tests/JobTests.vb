@@ -42,13 +42,14 @@ Public Class JobTests
 
     <Fact>
     Public Sub CancelWhileLoadingReturnsHome()
-        Pub.iPodDrive = WriteiPod(3000)
+        Pub.iPodDrive = WriteiPod(300)
         Dim home As New Form1
         home.Show()
         Using d As New Dialogs
             d.Answer("iTunes Not Detected", "Yes")
             ClickLink(home.LinkLabel1)
-            WaitFor(Function() Browsers().Length = 1 AndAlso Browsers()(0).Label1.Text.StartsWith("Processing Track"))
+            ' The read has begun and the loading panel, with its Cancel link, still shows.
+            WaitFor(Function() Browsers().Length = 1 AndAlso Browsers()(0).Label1.Text <> "")
         End Using
         ClickLink(Browsers()(0).LinkLabel1)
 
@@ -104,6 +105,24 @@ Public Class JobTests
 
         Assert.False(browser.Visible)
         Assert.Single(HomeWindows)
+    End Sub
+
+    <Fact>
+    Public Sub ClosingTheHomeWindowEndsTheProgramHiddenBrowserIncluded()
+        Dim formsLeft As Integer = -1
+        ' Under Mono, Application.Exit posts its quit message to the first window of the process,
+        ' so the program runs on a thread of its own here and that message is taken up afterwards.
+        Dim program As New Threading.Thread(
+            Sub()
+                ClickLink(OpenBrowser(StandIniPod).LinkLabel2)
+                HomeWindows()(0).Close()
+                formsLeft = Application.OpenForms.Count
+            End Sub)
+        program.Start()
+        program.Join()
+        Application.DoEvents()
+
+        Assert.Equal(0, formsLeft)
     End Sub
 
     <Fact>

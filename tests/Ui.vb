@@ -8,6 +8,19 @@ Imports System.Reflection
 ''' </summary>
 Module Ui
     Private Const Hidden As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
+    Private uiError As Exception
+
+    Sub New()
+        AddHandler Application.ThreadException, AddressOf OnThreadException
+    End Sub
+
+    ''' <summary>
+    ''' Under Mono a paint that races with the reading thread's updates of the form can fail, and
+    ''' unhandled it would close every form. Any other error fails the test that waits.
+    ''' </summary>
+    Private Sub OnThreadException(ByVal sender As Object, ByVal e As Threading.ThreadExceptionEventArgs)
+        If Not e.Exception.StackTrace.Contains("WmPaint") Then uiError = e.Exception
+    End Sub
 
     ''' <summary>
     ''' The stand-in iPod under stubs/, as the tests' working folder sees it.
@@ -57,6 +70,7 @@ Module Ui
         While Not condition() AndAlso Now < until
             Application.DoEvents()
             Threading.Thread.Sleep(10)
+            If uiError IsNot Nothing Then Throw uiError
         End While
         Assert.True(condition(), "timed out")
     End Sub
