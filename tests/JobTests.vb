@@ -38,23 +38,41 @@ Public Class JobTests
             "Morning Tide|Harbour Lights|Coastlines|3:05|3|0",
             "GlassSteps|Nora Vale|Quiet Rooms|3:34|5|1",
             "Long Road|Pine and Ash|Field Notes|62:03|0|2"}, Rows(browser))
+        CloseAll()
+
+        ' A few hundred songs are read while the form paints.
+        Assert.Equal("300|||0:00|0|299", Rows(OpenBrowser(WriteiPod(300))).Last())
     End Sub
 
-    <Fact>
-    Public Sub CancelWhileLoadingReturnsHome()
+    ''' <summary>
+    ''' Cancel, or the close button, while the database is read or while the list fills: the home
+    ''' window comes back, and its link reads the iPod again.
+    ''' </summary>
+    <Theory>
+    <InlineData("Cancel", "Processing Track")>
+    <InlineData("Close", "Processing Track")>
+    <InlineData("Close", "Adding Song")>
+    Public Sub CancelOrCloseWhileLoadingReturnsHome(ByVal way As String, ByVal stage As String)
         Pub.iPodDrive = WriteiPod(300)
         Dim home As New Form1
         home.Show()
-        Using d As New Dialogs
+        Dim clicked As Boolean
+        Using d As New Dialogs, clicker As New Timer With {.Interval = 10, .Enabled = True}
+            AddHandler clicker.Tick,
+                Sub()
+                    If clicked OrElse Browsers().Length <> 1 OrElse Not Browsers()(0).Label1.Text.StartsWith(stage) Then Exit Sub
+                    clicked = True
+                    If way = "Cancel" Then ClickLink(Browsers()(0).LinkLabel1) Else Raise(Browsers()(0).button_close, "OnClick", EventArgs.Empty)
+                End Sub
             d.Answer("iTunes Not Detected", "Yes")
             ClickLink(home.LinkLabel1)
-            ' The read has begun and the loading panel, with its Cancel link, still shows.
-            WaitFor(Function() Browsers().Length = 1 AndAlso Browsers()(0).Label1.Text <> "")
-        End Using
-        ClickLink(Browsers()(0).LinkLabel1)
+            WaitFor(Function() clicked AndAlso Browsers().Length = 0 AndAlso HomeWindows().Length = 1)
 
-        WaitFor(Function() Browsers().Length = 0)
-        Assert.Single(HomeWindows)
+            ClickLink(HomeWindows()(0).LinkLabel1)
+            WaitFor(Function() Browsers().Length = 1 AndAlso Not Browsers()(0).Panel1.Visible)
+        End Using
+
+        Assert.Equal(300, Rows(Browsers()(0)).Length)
     End Sub
 
     <Fact>

@@ -15,11 +15,10 @@ Module Ui
     End Sub
 
     ''' <summary>
-    ''' Under Mono a paint that races with the reading thread's updates of the form can fail, and
-    ''' unhandled it would close every form. Any other error fails the test that waits.
+    ''' Any error on the forms' thread fails the test that waits.
     ''' </summary>
     Private Sub OnThreadException(ByVal sender As Object, ByVal e As Threading.ThreadExceptionEventArgs)
-        If Not e.Exception.StackTrace.Contains("WmPaint") Then uiError = e.Exception
+        uiError = e.Exception
     End Sub
 
     ''' <summary>
@@ -70,7 +69,8 @@ Module Ui
         While Not condition() AndAlso Now < until
             Application.DoEvents()
             Threading.Thread.Sleep(10)
-            If uiError IsNot Nothing Then Throw uiError
+            Dim failure As Exception = Threading.Interlocked.Exchange(uiError, Nothing)
+            If failure IsNot Nothing Then Throw failure
         End While
         Assert.True(condition(), "timed out")
     End Sub
