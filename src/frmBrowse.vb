@@ -2,7 +2,7 @@ Option Compare Text
 Option Explicit On
 Public Class frmBrowse
     ''' <summary>
-    ''' Kept at form level so that the Cancel link can abort the reader thread.
+    ''' Kept at form level so that the Cancel link and Form1_Closing can abort the reader thread.
     ''' </summary>
     Dim iThread As Threading.Thread
 
@@ -388,6 +388,10 @@ Public Class frmBrowse
     ''' last, after the references are dropped.
     ''' </summary>
     Private Sub Form1_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+        ' Stop the reader thread, as the Cancel link does. It is not started yet when No is
+        ' answered in Load.
+        If Not iThread Is Nothing Then iThread.Abort()
+
         ' close the file
         FileClose(fileNo)
 
@@ -1122,20 +1126,22 @@ Public Class frmBrowse
     End Sub
 
     Private Sub delay_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles delay.Tick
-        ' The read runs on its own thread, and the timer turns itself off so this happens only
-        ' once per load.
+        ' The read is started from its own thread, which hands it to this form's thread, and the
+        ' timer turns itself off so this happens only once per load.
         iThread = New Threading.Thread(AddressOf ThreadsSub)
         iThread.Start()
         delay.Enabled = False
     End Sub
     ''' <summary>
     ''' Abort raises ThreadAbortException on this thread, so the loop body runs only once. Panel1,
-    ''' the loading panel, is hidden once the songs are listed.
+    ''' the loading panel, is hidden once the songs are listed. Controls may be set only from the
+    ''' form's thread, so Invoke runs the read and the Hide there while this thread waits; the
+    ''' read's DoEvents calls keep the form responsive.
     ''' </summary>
     Private Sub ThreadsSub()
         While True
-            ReadiTunesDB(SOURCES.iPod)
-            Me.Panel1.Hide()
+            Me.Invoke(New MethodInvoker(Sub() ReadiTunesDB(SOURCES.iPod)))
+            Me.Invoke(New MethodInvoker(AddressOf Me.Panel1.Hide))
             iThread.Abort()
         End While
     End Sub

@@ -62,10 +62,11 @@ Module Ui
     End Function
 
     ''' <summary>
-    ''' Pumps messages until condition holds, and fails the test after 20 seconds.
+    ''' Pumps messages until condition holds, and fails the test after 60 seconds: under Mono a read
+    ''' of a few hundred songs on the form's thread can take a dozen.
     ''' </summary>
     Sub WaitFor(ByVal condition As Func(Of Boolean))
-        Dim until As Date = Now.AddSeconds(20)
+        Dim until As Date = Now.AddSeconds(60)
         While Not condition() AndAlso Now < until
             Application.DoEvents()
             Threading.Thread.Sleep(10)
