@@ -179,7 +179,8 @@ Module Types
 #Region "String MHOD Types"
 
     ''' <summary>
-    ''' The fixed width of value differs per type, 110 characters here.
+    ''' The fixed width of value differs per type, 110 characters here. It is given in bytes, two
+    ''' for each UTF-16 character.
     ''' </summary>
     Public Structure MHOD_LOCATION_TYPE
         <VBFixedString(4)> Dim hID As String
@@ -192,7 +193,7 @@ Module Types
         Dim length As Integer
         Dim unk3 As Integer
         Dim unk4 As Integer
-        <VBFixedString(110)> Dim value As String
+        <VBFixedString(220)> Dim value As String
     End Structure
 
     Public Structure MHOD_ARTIST_TYPE
@@ -206,7 +207,7 @@ Module Types
         Dim length As Integer
         Dim unk3 As Integer
         Dim unk4 As Integer
-        <VBFixedString(30)> Dim value As String
+        <VBFixedString(60)> Dim value As String
     End Structure
 
     Public Structure MHOD_ALBUM_TYPE
@@ -220,7 +221,7 @@ Module Types
         Dim length As Integer
         Dim unk3 As Integer
         Dim unk4 As Integer
-        <VBFixedString(60)> Dim value As String
+        <VBFixedString(120)> Dim value As String
     End Structure
 
     Public Structure MHOD_GENRE_TYPE
@@ -234,7 +235,7 @@ Module Types
         Dim length As Integer
         Dim unk3 As Integer
         Dim unk4 As Integer
-        <VBFixedString(6)> Dim value As String
+        <VBFixedString(12)> Dim value As String
     End Structure
 
     Public Structure MHOD_FILETYPE_TYPE
@@ -248,7 +249,7 @@ Module Types
         Dim length As Integer
         Dim unk3 As Integer
         Dim unk4 As Integer
-        <VBFixedString(30)> Dim value As String
+        <VBFixedString(60)> Dim value As String
     End Structure
 
     Public Structure MHOD_EQSETTING_TYPE
@@ -262,7 +263,7 @@ Module Types
         Dim length As Integer
         Dim unk3 As Integer
         Dim unk4 As Integer
-        <VBFixedString(18)> Dim value As String
+        <VBFixedString(36)> Dim value As String
     End Structure
 
     Public Structure MHOD_COMMENT_TYPE
@@ -276,7 +277,7 @@ Module Types
         Dim length As Integer
         Dim unk3 As Integer
         Dim unk4 As Integer
-        <VBFixedString(138)> Dim value As String
+        <VBFixedString(276)> Dim value As String
     End Structure
 
     Public Structure MHOD_GROUPING_TYPE
@@ -290,7 +291,7 @@ Module Types
         Dim length As Integer
         Dim unk3 As Integer
         Dim unk4 As Integer
-        <VBFixedString(8)> Dim value As String
+        <VBFixedString(16)> Dim value As String
     End Structure
 
     Public Structure MHOD_COMPOSER_TYPE
@@ -304,7 +305,7 @@ Module Types
         Dim length As Integer
         Dim unk3 As Integer
         Dim unk4 As Integer
-        <VBFixedString(24)> Dim value As String
+        <VBFixedString(48)> Dim value As String
     End Structure
 
     Public Structure MHOD_TITLE_TYPE
@@ -318,7 +319,7 @@ Module Types
         Dim length As Integer
         Dim unk3 As Integer
         Dim unk4 As Integer
-        <VBFixedString(110)> Dim value As String
+        <VBFixedString(220)> Dim value As String
     End Structure
 
 #End Region
@@ -369,7 +370,8 @@ Module Types
 
 
             ' If destDir does not exist, destination stays Nothing, CopyTo throws and the function
-            ' returns False.
+            ' returns False. A folder name that the file system refuses does the same.
+            Try
             If Directory.Exists(destDir) Then
                               
 
@@ -408,7 +410,6 @@ Module Types
             songCopy = New System.IO.FileInfo(source)
             ' Passing False means no overwrite: an existing file at destination raises an
             ' exception and the result is False.
-            Try
                 ' Try the copy
                 songCopy.CopyTo(destination, False)
                 

@@ -31,6 +31,7 @@ Module XMLParser
             nodeList = xDoc.SelectNodes("/plist/dict/dict/dict")
             Return True
         Catch ex As Exception
+            xDoc = Nothing
             Return False
         End Try
     End Function
@@ -71,7 +72,7 @@ Module XMLParser
                     Else
                         Return String.Empty
                     End If
-                    sLoc = sLoc.Replace("%20", " ")
+                    sLoc = Uri.UnescapeDataString(sLoc)
                     Return sLoc
                 End If
             Next

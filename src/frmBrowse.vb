@@ -200,6 +200,7 @@ Public Class frmBrowse
 
         ' For this we will measure the text size using the font size specified in the ListView
         s = g.MeasureString(value, ListView1.Font)
+        g.Dispose()
 
         Return CInt(s.Width)
     End Function
@@ -288,8 +289,8 @@ Public Class frmBrowse
 
         ' Each ListView item stores the index of its song in iPodSongs() in the last column
 
-        'Get the directory to store the songs
-        FolderBrowserDialog1.ShowDialog()
+        'Get the directory to store the songs, or stop when the user cancels
+        If FolderBrowserDialog1.ShowDialog() <> DialogResult.OK Then Exit Sub
         Pub.songDestDirectory = FolderBrowserDialog1.SelectedPath
 
         cResult = MessageBox.Show("All checked songs will be copied.  Proceed?", "Confirm File Copy", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
@@ -321,8 +322,8 @@ Public Class frmBrowse
                 Me.ProgressBar1.Text = Me.Label3.Text
 
                 ' Copy the song specified by the index nIndex, to the pc directory selected by the user via FolderBrowser
-                ' We pass a false value so it does not create a new folder
-                If Me.iPodSongs(nIndex).CopySong(Pub.iPodDrive, Pub.songDestDirectory, False) Then
+                ' createDirectories decides whether Artist and Album folders are made
+                If Me.iPodSongs(nIndex).CopySong(Pub.iPodDrive, Pub.songDestDirectory, createDirectories) Then
                     Me.Label3.Text = "Copied " + Me.iPodSongs(nIndex).Title
                     Me.ProgressBar1.Text = Me.Label3.Text
                 Else
@@ -844,6 +845,11 @@ Public Class frmBrowse
 
                         mhodType = mhod_title.type
                         mhodLen = mhod_title.length
+                    Case Else
+                        ' A type not listed above keeps its own code with an empty value
+                        songBytes = New Byte() {}
+                        mhodType = mhod_pre.type
+                        mhodLen = 0
                 End Select
 
                 Dim song() As Char = System.Text.Encoding.Unicode.GetChars(songBytes)
@@ -888,6 +894,7 @@ Public Class frmBrowse
             ProgressBar1.Value = CInt(i + 1)
 
         Next
+        FileClose(fileNo)
 
         Label1.Text = "Finished processing songs"
         ProgressBar1.Value = 0
@@ -979,6 +986,7 @@ Public Class frmBrowse
 
         ' We have the item completely constructed, so now add it to our ListView
         lv.Items.Add(iPodListItem)
+        gr.Dispose()
     End Sub
 
     ''' <summary>

@@ -103,6 +103,19 @@ Public Class JobTests
         End Using
 
         Assert.Equal(New String() {IO.Path.Combine(folder, "GlassSteps.mp3")}, IO.Directory.GetFiles(folder))
+
+        ' Export all songs ticks every row and copies each into Artist\Album folders.
+        folder = NewFolder()
+        CType(Member(browser, "FolderBrowserDialog1"), FolderBrowserDialog).SelectedPath = folder
+        Using d As New Dialogs
+            d.Answer("Confirm Copy", "Yes")
+            d.Answer("Browse For Folder", "OK")
+            d.Answer("Confirm File Copy", "Yes")
+            GetType(frmBrowse).GetMethod("ExportAllSongs", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(browser, Nothing)
+        End Using
+
+        Assert.Equal({"Harbour Lights/Coastlines/Morning Tide.mp3", "Nora Vale/Quiet Rooms/GlassSteps.mp3", "Pine and Ash/Field Notes/Long Road.mp3"},
+                     IO.Directory.GetFiles(folder, "*", IO.SearchOption.AllDirectories).Select(Function(f) f.Substring(folder.Length + 1)).OrderBy(Function(f) f))
     End Sub
 
     <Fact>

@@ -1,6 +1,6 @@
 ''' <summary>
-''' The rules that the jobs rest on: the database checks of the read, what a song's row shows, and
-''' what CopySong refuses.
+''' The rules that the jobs rest on: the database checks of the read, what a song's row shows, what
+''' CopySong refuses, and where the PC library says a song is.
 ''' </summary>
 Public Class RuleTests
     Implements IDisposable
@@ -36,10 +36,16 @@ Public Class RuleTests
     End Sub
 
     <Fact>
-    Public Sub ATrackWithNoStringsStillLists()
-        Dim browser As frmBrowse = OpenBrowser(WriteiPod(1, stringCount:=0))
+    Public Sub ATrackListsWithNoStringsAStringOfAnUnknownTypeOrALongArtist()
+        For Each folder As String In {WriteiPod(1, stringCount:=0), WriteiPod(1, stringType:=CType(99, Types.MHOD_TYPE))}
+            Dim browser As frmBrowse = OpenBrowser(folder)
 
-        Assert.Equal(New String() {"|||0:00|0|0"}, Rows(browser))
+            Assert.Equal(New String() {"|||0:00|0|0"}, Rows(browser))
+            CloseAll()
+        Next
+
+        Dim artist As String = "The Distant Harbour Lights"
+        Assert.Equal(New String() {"|" & artist & "||0:00|0|0"}, Rows(OpenBrowser(WriteiPod(1, stringType:=Types.MHOD_TYPE.Artist, text:=artist))))
     End Sub
 
     <Theory>
@@ -62,7 +68,7 @@ Public Class RuleTests
     End Sub
 
     <Fact>
-    Public Sub CopySongWritesNothingOutsideTheChosenFolder()
+    Public Sub CopySongReturnsFalseForATargetOutsideTheFolderOrThatCannotBeMade()
         Dim folder As String = IO.Path.Combine(NewFolder(), "chosen")
         IO.Directory.CreateDirectory(folder)
         Dim song As New Types.SONG_OBJECT
@@ -71,6 +77,21 @@ Public Class RuleTests
 
         Assert.False(song.CopySong(StandIniPod, folder, True))
         Assert.False(IO.File.Exists(IO.Path.Combine(folder, "..", "..", "Song.mp3")))
+
+        ' An artist folder name longer than the file system allows
+        song.tags(2).data = New String("a"c, 300)
+        song.tags(3).data = "Album"
+        Assert.False(song.CopySong(StandIniPod, folder, True))
+    End Sub
+
+    <Fact>
+    Public Sub ALibrarySongsLocationIsItsUnescapedPath()
+        Dim library As String = IO.Path.Combine(NewFolder(), "iTunes Music Library.xml")
+        IO.File.WriteAllText(library, "<plist><dict><dict><dict><key>Track ID</key><integer>1</integer><key>Name</key><string>Song</string>" &
+                             "<key>Artist</key><string>Nora Vale</string><key>Location</key><string>file://localhost/C:/Music/Caf%C3%A9%20Song.mp3</string></dict></dict></dict></plist>")
+
+        Assert.True(XMLParser.LoadXMLDB(library))
+        Assert.Equal("C:/Music/Caf" & ChrW(233) & " Song.mp3", XMLParser.GetSongLocation("Song", "Nora Vale"))
     End Sub
 
     Private Function Tag(ByVal type As Types.MHOD_TYPE, ByVal data As String) As Types.SONG_TAG

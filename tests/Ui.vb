@@ -31,8 +31,10 @@ Module Ui
     ''' <summary>
     ''' Writes an iPod database into a new folder, the way frmBrowse reads it: songs tracks of one
     ''' title string each, whose headers claim trackCount tracks and stringCount strings a track.
+    ''' stringType and text give the string's type code and text in place of the title and its number.
     ''' </summary>
-    Function WriteiPod(ByVal songs As Integer, Optional ByVal trackCount As Integer = -1, Optional ByVal stringCount As Integer = 1) As String
+    Function WriteiPod(ByVal songs As Integer, Optional ByVal trackCount As Integer = -1, Optional ByVal stringCount As Integer = 1,
+                       Optional ByVal stringType As Types.MHOD_TYPE = Types.MHOD_TYPE.Title, Optional ByVal text As String = Nothing) As String
         Dim folder As String = NewFolder()
         Dim fileNo As Integer = FreeFile()
         IO.Directory.CreateDirectory(IO.Path.Combine(folder, "iPod_Control", "iTunes"))
@@ -45,9 +47,9 @@ Module Ui
         FilePut(fileNo, tl)
         For i As Integer = 1 To songs
             Dim ti As New Types.TI_OBJECT With {.hID = "mhit", .hLen = Len(ti), .nbrStrings = stringCount}
-            Dim title As New Types.MHOD_TITLE_TYPE With {.hID = "mhod", .hLen = 24, .tLen = Len(title), .type = Types.MHOD_TYPE.Title}
-            title.length = 2 * CStr(i).Length
-            title.value = String.Concat(CStr(i).Select(Function(c) c & Chr(0)))
+            Dim title As New Types.MHOD_TITLE_TYPE With {.hID = "mhod", .hLen = 24, .tLen = Len(title), .type = stringType}
+            title.value = String.Concat(If(text, CStr(i)).Select(Function(c) c & Chr(0)))
+            title.length = title.value.Length
             FilePut(fileNo, ti)
             FilePut(fileNo, title)
         Next
