@@ -461,10 +461,10 @@ Module Types
         Public ReadOnly Property FileExt() As String
             Get
                 Dim newPath As String
-                Dim recourse As System.IO.FileInfo
+                Dim songFile As System.IO.FileInfo
                 newPath = replace(Location, "\iPod_Control\Music\", "")
-                recourse = New System.IO.FileInfo(newPath)
-                Return recourse.Extension
+                songFile = New System.IO.FileInfo(newPath)
+                Return songFile.Extension
             End Get
         End Property
 

@@ -2,7 +2,7 @@ Option Compare Text
 Option Explicit On
 Public Class frmBrowse
     ''' <summary>
-    ''' Kept at form level so that the Cancel link and Form1_Closing can abort the reader thread.
+    ''' Kept at form level so that the Cancel link and frmBrowse_Closing can abort the reader thread.
     ''' </summary>
     Dim iThread As Threading.Thread
 
@@ -19,7 +19,7 @@ Public Class frmBrowse
     ' Declare global variables
     Private iTunesApp As iTunesLib.iTunesApp = New iTunesLib.iTunesAppClass       ' iTunes application instance
     ''' <summary>
-    ''' These COM references are released in Form1_Closing.
+    ''' These COM references are released in frmBrowse_Closing.
     ''' </summary>
     Private iPodSource As iTunesLib.IITIPodSource        ' iPod source pointer
     Private iPodPlaylistColl As iTunesLib.IITPlaylistCollection ' iPod library playlists
@@ -73,7 +73,7 @@ Public Class frmBrowse
     ''' <param name="e"></param>
     ''' <remarks>There's a multiple of things we need to do when the form firsts loads, and this is it.</remarks>
     '''
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmBrowse_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' GetValue returns the default "Notfound" when no "iTunesHelper" value exists under the
         ' key held in txtSubkey. Answering No closes the form; Yes carries on regardless.
         If My.Computer.Registry.GetValue(Me.txtSubkey.Text, "iTunesHelper", "Notfound") = "Notfound" Then
@@ -388,7 +388,7 @@ Public Class frmBrowse
     ''' Runs for every Close, including from the close buttons and LinkLabel1. Settings are saved
     ''' last, after the references are dropped.
     ''' </summary>
-    Private Sub Form1_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub frmBrowse_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         ' Stop the reader thread, as the Cancel link does. It is not started yet when No is
         ' answered in Load.
         If Not iThread Is Nothing Then iThread.Abort()
@@ -613,7 +613,7 @@ Public Class frmBrowse
         Dim j As Integer
         Dim k As Integer
 
-        ' The file number is kept at form level so that Form1_Closing can close the same file.
+        ' The file number is kept at form level so that frmBrowse_Closing can close the same file.
         fileNo = FreeFile()
 
         ' These are the type codes found in each string record's prefix. They are also cast to
@@ -992,7 +992,7 @@ Public Class frmBrowse
     ''' <summary>
     ''' Stored in Pub so that SaveSettings writes the latest size.
     ''' </summary>
-    Private Sub Form1_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub frmBrowse_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         ' Save current form size
         Pub.winWidth = Me.Width
         Pub.winHeight = Me.Height
@@ -1001,7 +1001,7 @@ Public Class frmBrowse
     ''' <summary>
     ''' Stored in Pub so that SaveSettings writes the latest position.
     ''' </summary>
-    Private Sub Form1_Move(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Move
+    Private Sub frmBrowse_Move(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Move
         ' Save current form moves
         Pub.winLeft = Me.Left
         Pub.winTop = Me.Top
@@ -1243,17 +1243,17 @@ Public Class frmBrowse
 
 
     Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Dim str As ListViewItem ' define item 
+        Dim selectedItem As ListViewItem ' define item 
         Dim intSongNum As Integer ' define a counter 
 
         ' check for selected items 
         If ListView1.SelectedItems.Count > 0 Then
 
-            ' Set first Selected Item as str 
-            str = ListView1.SelectedItems(0)
+            ' Set first Selected Item as selectedItem 
+            selectedItem = ListView1.SelectedItems(0)
 
             ' set indexer so we can change locations 
-            intSongNum = str.Index
+            intSongNum = selectedItem.Index
         End If
 
         MsgBox(intSongNum)
