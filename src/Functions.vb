@@ -17,7 +17,7 @@ Module Functions
     ''' The database's UTF-16 text arrives with a Chr(0) after each letter, and those are left out.
     ''' </summary>
     Public Function JoinCharArray(ByVal chars() As Char) As String
-        Return New String(chars).Replace(Chr(0), "")
+        Return New String(chars).Replace(vbNullChar, "")
     End Function
 
     ''' <summary>

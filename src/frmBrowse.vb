@@ -456,53 +456,53 @@ Public Class frmBrowse
 
         ' load the playlist to export
         str.Append("Name")
-        str.Append(Chr(9)) ' tab 1
+        str.Append(vbTab) ' tab 1
         str.Append("Artist")
-        str.Append(Chr(9)) ' tab 2
+        str.Append(vbTab) ' tab 2
         str.Append("Composer")
-        str.Append(Chr(9)) ' tab 3
+        str.Append(vbTab) ' tab 3
         str.Append("Album")
-        str.Append(Chr(9)) ' tab 4
+        str.Append(vbTab) ' tab 4
         str.Append("Grouping")
-        str.Append(Chr(9)) ' tab 5
+        str.Append(vbTab) ' tab 5
         str.Append("Genre")
-        str.Append(Chr(9)) ' tab 6
+        str.Append(vbTab) ' tab 6
         str.Append("Size")
-        str.Append(Chr(9)) ' tab 7
+        str.Append(vbTab) ' tab 7
         str.Append("Time")
-        str.Append(Chr(9)) ' tab 8
+        str.Append(vbTab) ' tab 8
         str.Append("Disc Number")
-        str.Append(Chr(9)) ' tab 9
+        str.Append(vbTab) ' tab 9
         str.Append("Disc Count")
-        str.Append(Chr(9)) ' tab 10
+        str.Append(vbTab) ' tab 10
         str.Append("Track Number")
-        str.Append(Chr(9)) ' tab 11
+        str.Append(vbTab) ' tab 11
         str.Append("Track Count")
-        str.Append(Chr(9)) ' tab 12
+        str.Append(vbTab) ' tab 12
         str.Append("Year")
-        str.Append(Chr(9)) ' tab 13
+        str.Append(vbTab) ' tab 13
         str.Append("Date Modified")
-        str.Append(Chr(9)) ' tab 14
+        str.Append(vbTab) ' tab 14
         str.Append("Date Added")
-        str.Append(Chr(9)) ' tab 15
+        str.Append(vbTab) ' tab 15
         str.Append("Bit Rate")
-        str.Append(Chr(9)) ' tab 16
+        str.Append(vbTab) ' tab 16
         str.Append("Sample Rate")
-        str.Append(Chr(9)) ' tab 17
+        str.Append(vbTab) ' tab 17
         str.Append("Volume Adjustment")
-        str.Append(Chr(9)) ' tab 18
+        str.Append(vbTab) ' tab 18
         str.Append("Kind")
-        str.Append(Chr(9)) ' tab 19
+        str.Append(vbTab) ' tab 19
         str.Append("Equalizer")
-        str.Append(Chr(9)) ' tab 20
+        str.Append(vbTab) ' tab 20
         str.Append("Comments")
-        str.Append(Chr(9)) ' tab 21
+        str.Append(vbTab) ' tab 21
         str.Append("Play Count")
-        str.Append(Chr(9)) ' tab 22
+        str.Append(vbTab) ' tab 22
         str.Append("Last Played")
-        str.Append(Chr(9)) ' tab 23
+        str.Append(vbTab) ' tab 23
         str.Append("My Rating")
-        str.Append(Chr(9)) ' tab 24
+        str.Append(vbTab) ' tab 24
         str.Append("Location")
 
         Return str.ToString
@@ -517,53 +517,53 @@ Public Class frmBrowse
 
         ' load the playlist to export
         str.Append(track.Name)
-        str.Append(Chr(9)) ' tab 1
+        str.Append(vbTab) ' tab 1
         str.Append(track.Artist)
-        str.Append(Chr(9)) ' tab 2
+        str.Append(vbTab) ' tab 2
         str.Append(track.Composer)
-        str.Append(Chr(9)) ' tab 3
+        str.Append(vbTab) ' tab 3
         str.Append(track.Album)
-        str.Append(Chr(9)) ' tab 4
+        str.Append(vbTab) ' tab 4
         str.Append(track.Grouping)
-        str.Append(Chr(9)) ' tab 5
+        str.Append(vbTab) ' tab 5
         str.Append(track.Genre)
-        str.Append(Chr(9)) ' tab 6
+        str.Append(vbTab) ' tab 6
         str.Append(track.Size)
-        str.Append(Chr(9)) ' tab 7
+        str.Append(vbTab) ' tab 7
         str.Append(track.Time)
-        str.Append(Chr(9)) ' tab 8
+        str.Append(vbTab) ' tab 8
         str.Append(track.DiscNumber)
-        str.Append(Chr(9)) ' tab 9
+        str.Append(vbTab) ' tab 9
         str.Append(track.DiscCount)
-        str.Append(Chr(9)) ' tab 10
+        str.Append(vbTab) ' tab 10
         str.Append(track.TrackNumber)
-        str.Append(Chr(9)) ' tab 11
+        str.Append(vbTab) ' tab 11
         str.Append(track.TrackCount)
-        str.Append(Chr(9)) ' tab 12
+        str.Append(vbTab) ' tab 12
         str.Append(track.Year)
-        str.Append(Chr(9)) ' tab 13
+        str.Append(vbTab) ' tab 13
         str.Append(track.ModificationDate)
-        str.Append(Chr(9)) ' tab 14
+        str.Append(vbTab) ' tab 14
         str.Append(track.DateAdded)
-        str.Append(Chr(9)) ' tab 15
+        str.Append(vbTab) ' tab 15
         str.Append(track.BitRate)
-        str.Append(Chr(9)) ' tab 16
+        str.Append(vbTab) ' tab 16
         str.Append(track.SampleRate)
-        str.Append(Chr(9)) ' tab 17
+        str.Append(vbTab) ' tab 17
         str.Append(track.VolumeAdjustment)
-        str.Append(Chr(9)) ' tab 18
+        str.Append(vbTab) ' tab 18
         str.Append(track.Kind)
-        str.Append(Chr(9)) ' tab 19
+        str.Append(vbTab) ' tab 19
         str.Append(track.EQ)
-        str.Append(Chr(9)) ' tab 20
+        str.Append(vbTab) ' tab 20
         str.Append(track.Comment)
-        str.Append(Chr(9)) ' tab 21
+        str.Append(vbTab) ' tab 21
         str.Append(track.PlayedCount)
-        str.Append(Chr(9)) ' tab 22
+        str.Append(vbTab) ' tab 22
         str.Append(track.PlayedDate)
-        str.Append(Chr(9)) ' tab 23
+        str.Append(vbTab) ' tab 23
         str.Append(track.Rating)
-        str.Append(Chr(9)) ' tab 24
+        str.Append(vbTab) ' tab 24
         ' Last column, so no tab follows it.
         str.Append(XMLParser.GetSongLocation(track.Name, track.Artist))
 
