@@ -346,7 +346,7 @@ Module Types
         ''' would fall outside destDir.
         ''' </summary>
         Public Function CopySong(ByVal srcDrive As String, ByVal destDir As String, Optional ByVal createDirectories As Boolean = False) As Boolean
-            Dim source, destination, fileName, artistName, albumName As String
+            Dim source, destination, fileName As String
             Dim songCopy as system.io.fileinfo
                 ' first format srcDrive correctly
             If srcDrive.EndsWith("\") Then srcDrive = srcDrive.Substring(0, srcDrive.Length - 1)
@@ -390,12 +390,10 @@ Module Types
                 Else
                     ' Artist and Album are used unscrubbed as folder names. The IsInsideFolder
                     ' check below is what keeps the result under destDir.
-                    artistName = Me.Artist
-                    albumName = Me.Album
                     If destDir.EndsWith("\") Then
-                        Destination = destDir & artistName & "\" & albumName & "\" & fileName
+                        destination = destDir & Me.Artist & "\" & Me.Album & "\" & fileName
                     Else
-                        Destination = destDir & "\" & artistName & "\" & albumName & "\" & fileName
+                        destination = destDir & "\" & Me.Artist & "\" & Me.Album & "\" & fileName
                     End If
                     If Not IsInsideFolder(destDir, destination) Then Return False
                     ' create the artist & album name folders if they dont exist
@@ -412,8 +410,6 @@ Module Types
             ' exception and the result is False.
                 ' Try the copy
                 songCopy.CopyTo(destination, False)
-                
-                songCopy=Nothing
 
                 ' success
                 Return True
